@@ -38,6 +38,7 @@ Partial Class frmMain
     Friend WithEvents chkUpdateID3Tag As System.Windows.Forms.CheckBox
     Friend WithEvents dlgOpenFile As System.Windows.Forms.OpenFileDialog
     Friend WithEvents dlgFolderBrowser As System.Windows.Forms.FolderBrowserDialog
+    Friend WithEvents tmrRefresh As System.Windows.Forms.Timer
 
     'Required by the Windows Form Designer
     Private components As System.ComponentModel.IContainer
@@ -73,6 +74,7 @@ Partial Class frmMain
         Me.chkUpdateID3Tag = New System.Windows.Forms.CheckBox()
         Me.dlgOpenFile = New System.Windows.Forms.OpenFileDialog()
         Me.dlgFolderBrowser = New System.Windows.Forms.FolderBrowserDialog()
+        Me.tmrRefresh = New System.Windows.Forms.Timer(Me.components)
         CType(Me.dgMP3Files, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.SuspendLayout()
         '
@@ -137,6 +139,7 @@ Partial Class frmMain
         Me.colStatus.Width = 110
         Me.colLastErrorMessage.DataGridTextBoxColumnName = "colLastErrorMessage"
         Me.colLastErrorMessage.MappingName = "LastErrorMessage"
+        Me.colLastErrorMessage.NullText = ""
         Me.colLastErrorMessage.ReadOnly = True
         Me.colLastErrorMessage.Width = 200
         '
@@ -189,6 +192,10 @@ Partial Class frmMain
         '
         Me.dlgOpenFile.Filter = "MP3 (*.mp3)|*.mp3"
         Me.dlgOpenFile.Multiselect = True
+        '
+        'tmrRefresh
+        '
+        Me.tmrRefresh.Interval = 250
         '
         'frmMain
         '

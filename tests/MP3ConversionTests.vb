@@ -1,4 +1,3 @@
-Imports System.Text.RegularExpressions
 Imports WaveLib
 Imports Yeti.Lame
 Imports Yeti.MMedia.Mp3
@@ -97,6 +96,7 @@ Public Class MP3ConversionTests
         Assert.Equal(strSerial, objRegistration.CalculateSerial(strKey, "one"))
         Assert.NotEqual(strSerial, objRegistration.CalculateSerial(strKey, "two"))
     End Sub
+
     Public Sub Dispose() Implements IDisposable.Dispose
         Directory.Delete(m_strFolder, True)
     End Sub

@@ -46,6 +46,9 @@ Public Class frmMainTests
         Assert.Equal(New Date(2002, 3, 4, 5, 6, 7), drFile.DateToSet)
         Assert.Equal("Waiting", drFile.Status)
         Assert.Equal("Waiting", drFile.QueueState)
+        ' The grid takes the user to the singer cell to edit it.
+        frmTest.dgMP3Files.CurrentCell = New DataGridCell(0, 1)
+        Assert.Equal(1, frmTest.dgMP3Files.CurrentCell.ColumnNumber)
 
         drFile.Singer = "Ab"
         frmTest.mnuFullWidthNames.PerformClick()
@@ -77,6 +80,7 @@ Public Class frmMainTests
         Assert.Equal("Waiting", Rows(frmTest)(1)("QueueState"))
         frmTest.Close()
     End Sub
+
     Public Sub Dispose() Implements IDisposable.Dispose
         Directory.Delete(m_strFolder, True)
     End Sub
