@@ -28,7 +28,7 @@ Public Class MP3Conversion
 
     ''' <summary>
     ''' QueueState always ends as "Done". Status becomes "Finished" only when every step succeeds;
-    ''' otherwise it keeps the last text written before the failure.
+    ''' otherwise it names the failure, and LastErrorMessage holds its message.
     ''' </summary>
     Public Sub StartConvertMP3()
 
@@ -42,6 +42,11 @@ Public Class MP3Conversion
                 System.IO.File.Copy(drMP3File.FullPath, Path.Combine(m_strOutputFolder, drMP3File.FileName))
             End If
         Catch ex As Exception
+            ' ChangeBitRate sets its own Status and message; a failed header read or copy has none.
+            If drMP3File.Status <> "Error Encoding" AndAlso drMP3File.Status <> "Cancelled" Then
+                drMP3File.Status = "Error"
+                drMP3File.LastErrorMessage = ex.Message
+            End If
             drMP3File.QueueState = "Done"
             Exit Sub
         End Try
@@ -82,7 +87,8 @@ Public Class MP3Conversion
         Try
             Mp3File = New Mp3Stream(drMP3File.FullPath)
             Dim LameConfig As BE_CONFIG
-            Dim Format As New WaveFormat(0, 16, Mp3File.ChannelCount)
+            ' Mp3Stream decodes to 16-bit stereo at the file's own sample rate.
+            Dim Format As New WaveFormat(Mp3File.Frequency, 16, 2)
             Dim intBufferSize, intContinueCounter As Integer
             Dim bytBuffer As Byte()
             Dim intByte As Integer = 0
@@ -90,7 +96,7 @@ Public Class MP3Conversion
             Dim br As UInteger = 0
             br = UInteger.Parse(m_intBitRate.ToString())
             ' A negative m_intBitRate makes UInteger.Parse throw, which ends as "Error Encoding".
-            LameConfig = New BE_CONFIG(New WaveFormat(44100, 16, 2), br)
+            LameConfig = New BE_CONFIG(Format, br)
             outputWriter = New StreamWriter(Path.Combine(m_strOutputFolder, drMP3File.FileName))
             Mp3Writer = New Mp3Writer(outputWriter.BaseStream, New Mp3WriterConfig(Format, LameConfig))
 
@@ -157,6 +163,8 @@ Public Class MP3Conversion
             ' Both streams are closed on every path before any captured exception is rethrown to
             ' StartConvertMP3.
             If Not Mp3Writer Is Nothing Then Mp3Writer.Close()
+            ' Without a writer, the output stream is closed on its own.
+            If Mp3Writer Is Nothing AndAlso Not outputWriter Is Nothing Then outputWriter.Close()
             If Not Mp3File Is Nothing Then Mp3File.Close()
             If Not objOuterEx Is Nothing Then Throw objOuterEx
         End Try
@@ -213,7 +221,7 @@ Public Class MP3Conversion
     Private Function NoNeedToReEncode(ByVal a_strFilePath As String, ByVal a_intBitRate As Integer) As Boolean
         Dim clsMP3Header As MP3Header = New MP3Header
         ' If the header cannot be read, the exception reaches StartConvertMP3, which marks the row
-        ' Done without producing output.
+        ' Done with an error and without producing output.
         clsMP3Header.ReadMP3Information(a_strFilePath)
 
         ' A variable bit rate file is always re-encoded, even when its reported bit rate equals

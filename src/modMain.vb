@@ -9,6 +9,7 @@ Module modMain
         Dim objfrmSplash As New frmSplash
         ' ShowDialog blocks until the splash closes, so frmMain starts only after it.
         objfrmSplash.ShowDialog()
+        objfrmSplash.Dispose()
         Application.Run(New frmMain)
     End Sub
 End Module

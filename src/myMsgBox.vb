@@ -3,8 +3,8 @@ Imports System.Resources
 
 Public Class myMsgBox
     ''' <summary>
-    ''' Builds the prompt from resource keys split on ";", one line per key. Any exception while
-    ''' building the text shows a_strPromptIfNotFound instead.
+    ''' Builds the prompt from resource keys split on ";", one line per key. A missing key, or any
+    ''' other exception while building the text, shows a_strPromptIfNotFound instead.
     ''' </summary>
     Public Shared Function MsgBox( _
         ByVal a_strLookUpPrompt As String, _
@@ -31,6 +31,7 @@ Public Class myMsgBox
             For i = 0 To strMsgs.Length - 1
                 ' Get the result from resource file according to the key
                 strMsg = objRM.GetString(strMsgs(i), a_objCulture)
+                If strMsg Is Nothing Then Throw New MissingManifestResourceException(strMsgs(i))
 
                 ' Add parameters into the message
                 If Not a_strParameters Is Nothing Then

@@ -17,6 +17,12 @@ Namespace Mp3Sharp
             End Get
         End Property
 
+        Public ReadOnly Property Frequency() As Integer
+            Get
+                Return m_objFile.SampleRate
+            End Get
+        End Property
+
         ' NLayer counts 4 bytes a sample and channel.
         Public ReadOnly Property Position() As Long
             Get

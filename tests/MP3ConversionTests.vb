@@ -13,12 +13,12 @@ Public Class MP3ConversionTests
     ''' <summary>
     ''' Writes a_intSeconds of a 440 Hz stereo tone as a constant-rate MP3.
     ''' </summary>
-    Friend Shared Function MakeMp3(ByVal a_strPath As String, ByVal a_intBitRate As Integer, ByVal a_intSeconds As Integer) As String
-        Dim objFormat As New WaveFormat(44100, 16, 2)
+    Friend Shared Function MakeMp3(ByVal a_strPath As String, ByVal a_intBitRate As Integer, ByVal a_intSeconds As Integer, Optional ByVal a_intSampleRate As Integer = 44100) As String
+        Dim objFormat As New WaveFormat(a_intSampleRate, 16, 2)
         Dim objWriter As New Mp3Writer(File.Create(a_strPath), New Mp3WriterConfig(objFormat, New BE_CONFIG(objFormat, CUInt(a_intBitRate))))
-        Dim bytPcm(44100 * 4 - 1) As Byte
+        Dim bytPcm(a_intSampleRate * 4 - 1) As Byte
         For i As Integer = 0 To bytPcm.Length - 1 Step 2
-            BitConverter.GetBytes(CShort(Math.Sin((i \ 4) * 2 * Math.PI * 440 / 44100) * 8000)).CopyTo(bytPcm, i)
+            BitConverter.GetBytes(CShort(Math.Sin((i \ 4) * 2 * Math.PI * 440 / a_intSampleRate) * 8000)).CopyTo(bytPcm, i)
         Next
         For i As Integer = 1 To a_intSeconds
             objWriter.Write(bytPcm, 0, bytPcm.Length)
@@ -57,6 +57,14 @@ Public Class MP3ConversionTests
             Dim objTag As TagLib.Tag = objFile.GetTag(TagLib.TagTypes.Id3v2)
             Assert.Equal("Singer", objTag.FirstPerformer)
             Assert.Equal("Song", objTag.Title)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ReEncodesAtTheSourceSampleRate()
+        Convert(MakeMp3(Path.Combine(m_strFolder, "e.mp3"), 64, 2, 22050), 32, False)
+        Using objFile As TagLib.File = TagLib.File.Create(Path.Combine(m_strOutputFolder, "e.mp3"))
+            Assert.InRange(objFile.Properties.Duration.TotalSeconds, 1.9, 2.2)
         End Using
     End Sub
 

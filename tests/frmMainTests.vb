@@ -81,6 +81,25 @@ Public Class frmMainTests
         frmTest.Close()
     End Sub
 
+    <Fact>
+    Public Sub MissingTextShowsTheFallbackPrompt()
+        Dim strShown As String = Nothing
+        Dim tmrClose As New System.Windows.Forms.Timer With {.Interval = 100, .Enabled = True}
+        AddHandler tmrClose.Tick, Sub()
+                                      For Each frmOpen As Form In Application.OpenForms
+                                          If frmOpen.GetType().Name = "MessageBoxForm" Then
+                                              ' Mono's message box keeps its text in this field.
+                                              strShown = CStr(frmOpen.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(frmOpen))
+                                              frmOpen.Close()
+                                              Exit For
+                                          End If
+                                      Next
+                                  End Sub
+        myMsgBox.MsgBox("noSuchText", "Fallback", MsgBoxStyle.OkOnly, "", Globalization.CultureInfo.InvariantCulture)
+        tmrClose.Dispose()
+        Assert.Equal("Fallback", strShown)
+    End Sub
+
     Public Sub Dispose() Implements IDisposable.Dispose
         Directory.Delete(m_strFolder, True)
     End Sub
