@@ -11,7 +11,7 @@ Namespace Mp3Sharp
             m_objFile = New NLayer.MpegFile(a_strPath)
         End Sub
 
-        Public ReadOnly Property ChannelCount() As Integer
+        Private ReadOnly Property ChannelCount() As Integer
             Get
                 Return m_objFile.Channels
             End Get
