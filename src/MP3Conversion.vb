@@ -116,7 +116,7 @@ Public Class MP3Conversion
                     ' Status is rewritten only when the whole percentage changes, not on every
                     ' read.
                     If intProgress <> intNewProgress Then
-                        drMP3File.Status = "Encoding (" & Math.Round(intNewProgress, 0) & "%)"
+                        drMP3File.Status = "Encoding (" & intNewProgress & "%)"
                         intProgress = intNewProgress
                     End If
 
@@ -126,7 +126,7 @@ Public Class MP3Conversion
                         Do
                             intNewProgress = CInt(Mp3File.Position / Mp3File.Length * 100)
                             If intProgress <> intNewProgress Then
-                                drMP3File.Status = "Encoding (" & Math.Round(intNewProgress, 0) & "%)"
+                                drMP3File.Status = "Encoding (" & intNewProgress & "%)"
                                 intProgress = intNewProgress
                             End If
                             ReDim bytBuffer(Mp3Writer.OptimalBufferSize)
